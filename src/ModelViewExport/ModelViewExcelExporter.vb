@@ -458,7 +458,7 @@ Namespace ModelViewExport
                     ' The loop does not stop at the first match; any one enabled requirement for
                     ' this exchange requirement's uuid is enough.
                     For Each requirement As RequirementsRequirement In mvdConcept.Requirements
-                      If requirement.exchangeRequirement = _exchangeRequirement.uuid AndAlso requirement.requirement = RequirementType.Enabled Then
+                      If requirement.exchangeRequirement = _exchangeRequirement.uuid AndAlso requirement.requirement = RequirementsRequirementRequirement.mandatory Then
                         requirementFound = True
                       End If
                     Next

@@ -79,7 +79,7 @@ Friend Class PropertyResolver
     ''' Both the property name and the required value must be non-blank; a rule with only one of
     ''' them has no fallback.
     ''' </summary>
-    Friend Function HasFallback() As Boolean
+    Friend Function IsProposed() As Boolean
         Return Not String.IsNullOrWhiteSpace(PropertyName) AndAlso Not String.IsNullOrWhiteSpace(GetFallback())
     End Function
 

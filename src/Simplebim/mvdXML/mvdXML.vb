@@ -931,4 +931,362 @@ Namespace Simplebim.mvdXML
             End Set
         End Property
     End Class
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1"),
+     System.Xml.Serialization.XmlRootAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1", IsNullable:=False)>
+    Public Class ModelView
+
+        ''' <summary>
+        ''' The exchange requirements of this view, in a wrapper element; a view without them leaves
+        ''' this Nothing.
+        ''' </summary>
+        Private exchangeRequirementsField() As ModelViewExchangeRequirement
+
+        ''' <summary>
+        ''' One ConceptRoot element per root entity, inside a Roots wrapper.
+        ''' </summary>
+        Private rootsField() As ConceptRoot
+
+        Private uuidField As String
+
+        Private nameField As String
+
+        Private applicableSchemaField As String
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlArrayItemAttribute("ExchangeRequirement", IsNullable:=False)>
+        Public Property ExchangeRequirements() As ModelViewExchangeRequirement()
+            Get
+                Return Me.exchangeRequirementsField
+            End Get
+            Set(ByVal value As ModelViewExchangeRequirement())
+                Me.exchangeRequirementsField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlArrayItemAttribute(IsNullable:=False)>
+        Public Property Roots() As ConceptRoot()
+            Get
+                Return Me.rootsField
+            End Get
+            Set(ByVal value As ConceptRoot())
+                Me.rootsField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property uuid() As String
+            Get
+                Return Me.uuidField
+            End Get
+            Set(ByVal value As String)
+                Me.uuidField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set(ByVal value As String)
+                Me.nameField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute()>
+        Public Property applicableSchema() As String
+            Get
+                Return Me.applicableSchemaField
+            End Get
+            Set(ByVal value As String)
+                Me.applicableSchemaField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True, [Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1")>
+    Public Class ModelViewExchangeRequirement
+
+        ''' <summary>
+        ''' Concept requirements point at an exchange requirement through this uuid.
+        ''' </summary>
+        Private uuidField As String
+
+        Private nameField As String
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property uuid() As String
+            Get
+                Return Me.uuidField
+            End Get
+            Set(ByVal value As String)
+                Me.uuidField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set(ByVal value As String)
+                Me.nameField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1"),
+     System.Xml.Serialization.XmlRootAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1", IsNullable:=False)>
+    Public Class ConceptRoot
+
+        Private applicabilityField As ConceptRootApplicability
+
+        Private conceptsField() As Concept
+
+        Private nameField As String
+
+        Private applicableRootEntityField As String
+
+        '''<remarks/>
+        Public Property Applicability() As ConceptRootApplicability
+            Get
+                Return Me.applicabilityField
+            End Get
+            Set(ByVal value As ConceptRootApplicability)
+                Me.applicabilityField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlArrayItemAttribute(IsNullable:=False)>
+        Public Property Concepts() As Concept()
+            Get
+                Return Me.conceptsField
+            End Get
+            Set(ByVal value As Concept())
+                Me.conceptsField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set(ByVal value As String)
+                Me.nameField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property applicableRootEntity() As String
+            Get
+                Return Me.applicableRootEntityField
+            End Get
+            Set(ByVal value As String)
+                Me.applicableRootEntityField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True, [Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1")>
+    Public Class ConceptRootApplicability
+
+        Private templateField As GenericReference
+
+        Private templateRulesField As TemplateRules
+
+        '''<remarks/>
+        Public Property Template() As GenericReference
+            Get
+                Return Me.templateField
+            End Get
+            Set(ByVal value As GenericReference)
+                Me.templateField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        Public Property TemplateRules() As TemplateRules
+            Get
+                Return Me.templateRulesField
+            End Get
+            Set(ByVal value As TemplateRules)
+                Me.templateRulesField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1"),
+     System.Xml.Serialization.XmlRootAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1", IsNullable:=False)>
+    Public Class Concept
+
+        Private templateField As GenericReference
+
+        Private requirementsField() As RequirementsRequirement
+
+        Private templateRulesField As TemplateRules
+
+        Private nameField As String
+
+        '''<remarks/>
+        Public Property Template() As GenericReference
+            Get
+                Return Me.templateField
+            End Get
+            Set(ByVal value As GenericReference)
+                Me.templateField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlArrayItemAttribute("Requirement", IsNullable:=False)>
+        Public Property Requirements() As RequirementsRequirement()
+            Get
+                Return Me.requirementsField
+            End Get
+            Set(ByVal value As RequirementsRequirement())
+                Me.requirementsField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        Public Property TemplateRules() As TemplateRules
+            Get
+                Return Me.templateRulesField
+            End Get
+            Set(ByVal value As TemplateRules)
+                Me.templateRulesField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set(ByVal value As String)
+                Me.nameField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True, [Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1")>
+    Public Class RequirementsRequirement
+
+        Private exchangeRequirementField As String
+
+        Private requirementField As RequirementsRequirementRequirement
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute(DataType:="normalizedString")>
+        Public Property exchangeRequirement() As String
+            Get
+                Return Me.exchangeRequirementField
+            End Get
+            Set(ByVal value As String)
+                Me.exchangeRequirementField = value
+            End Set
+        End Property
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute()>
+        Public Property requirement() As RequirementsRequirementRequirement
+            Get
+                Return Me.requirementField
+            End Get
+            Set(ByVal value As RequirementsRequirementRequirement)
+                Me.requirementField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1"),
+     System.Xml.Serialization.XmlRootAttribute([Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1", IsNullable:=False)>
+    Public Class TemplateRules
+
+        ''' <summary>
+        ''' TemplateRule and nested TemplateRules elements share this one array in document order,
+        ''' so a rule and a group can be told apart only by the type of each item.
+        ''' </summary>
+        Private itemsField() As Object
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlElementAttribute("TemplateRule", GetType(TemplateRulesTemplateRule)),
+         System.Xml.Serialization.XmlElementAttribute("TemplateRules", GetType(TemplateRules))>
+        Public Property Items() As Object()
+            Get
+                Return Me.itemsField
+            End Get
+            Set(ByVal value As Object())
+                Me.itemsField = value
+            End Set
+        End Property
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.6.81.0"),
+     System.SerializableAttribute(),
+     System.Diagnostics.DebuggerStepThroughAttribute(),
+     System.ComponentModel.DesignerCategoryAttribute("code"),
+     System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True, [Namespace]:="http://buildingsmart-tech.org/mvd/XML/1.1")>
+    Public Class TemplateRulesTemplateRule
+
+        Private parametersField As String
+
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute()>
+        Public Property Parameters() As String
+            Get
+                Return Me.parametersField
+            End Get
+            Set(ByVal value As String)
+                Me.parametersField = value
+            End Set
+        End Property
+    End Class
 End Namespace
