@@ -15,6 +15,12 @@ Public MustInherit Class PaletteTest
     Protected ReadOnly Palette As New paletteMvdXml()
     Protected ReadOnly Control As controlMvdXml
 
+    ''' <summary>Mono's file dialog falls back to the desktop folder when the folder it remembers is
+    ''' gone, and refuses to open any path while that folder is missing too: a desktop has one.</summary>
+    Shared Sub New()
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+    End Sub
+
     Protected Sub New()
         Control = Show(Palette)
     End Sub

@@ -44,17 +44,23 @@ Public Class TemplateTests
         Assert.True(Control.ussTemplateRules.Workbook.Worksheets.Exists("Sheet1"))
     End Sub
 
-    <Fact>
-    Public Sub ApplyWritesTheShownWorkbookToATemporaryFileForTheTemplateEngine()
+    ''' <summary>Generates, then enables Apply and Save as Generate would past the hidden catalog.</summary>
+    Private Sub GenerateAndEnableApplyAndSave()
         ChooseView()
         Generate()
-        ' Generate stops at the hidden catalog before it enables Apply; enable it as it would.
-        Control.ucmdApplyGroups.Enabled = True
-        Control.ucmdApplyRules.Enabled = True
+        For Each button As Button In {Control.ucmdApplyGroups, Control.ucmdApplyRules, Control.ucmdSaveGroups, Control.ucmdSaveRules}
+            button.Enabled = True
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ApplyWritesTheShownWorkbookToATemporaryFileForTheTemplateEngineEachTime()
+        GenerateAndEnableApplyAndSave()
         Using log As New EventLogRecorder()
-            Assert.Equal(0, Click(Control.ucmdApplyGroups))
-            Assert.Equal(0, Click(Control.ucmdApplyRules))
-            Assert.Equal(2, log.Items.Count)
+            For Each apply As Button In {Control.ucmdApplyGroups, Control.ucmdApplyGroups, Control.ucmdApplyRules, Control.ucmdApplyRules}
+                Assert.Equal(0, Click(apply))
+            Next
+            Assert.Equal(4, log.Items.Count)
             For Each item As EventLogItemEventArgs In log.Items
                 Dim applied As String = item.Text.Split(" "c)(1)
                 Assert.EndsWith(".xlsx", applied)
@@ -64,15 +70,13 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
-    Public Sub SaveWritesTheShownWorkbooksAsXlsx()
-        ChooseView()
-        Generate()
-        ' Enabled as Generate would, past the hidden catalog.
-        Control.ucmdSaveGroups.Enabled = True
-        Control.ucmdSaveRules.Enabled = True
+    Public Sub SaveWritesTheShownWorkbooksAsXlsxAfterTheyWereApplied()
+        GenerateAndEnableApplyAndSave()
         Dim groups As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         Dim rules As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
         Try
+            Assert.Equal(0, Click(Control.ucmdApplyGroups))
+            Assert.Equal(0, Click(Control.ucmdApplyGroups))
             Assert.Equal(1, Click(Control.ucmdSaveGroups, ChooseFile(groups)))
             Assert.Equal(1, Click(Control.ucmdSaveRules, ChooseFile(rules)))
             Assert.True(Workbook.Load(groups).Worksheets.Exists("Sheet1"))

@@ -28,19 +28,20 @@ Namespace Infragistics.Documents.Excel
             Return New Workbook(New ClosedXML.Excel.XLWorkbook(stream))
         End Function
 
-        ''' <summary>Saves as xlsx. ClosedXML cannot write a workbook without sheets, so an empty
-        ''' workbook is written with one blank sheet, which is removed again afterwards.</summary>
+        ''' <summary>Writes the whole workbook as xlsx each time. ClosedXML takes what it saved to as
+        ''' the base of its next save, so it saves to a stream kept in memory, never to a file that
+        ''' may be gone later. ClosedXML cannot write a workbook without sheets, so an empty workbook
+        ''' is written with one blank sheet, which is removed again afterwards.</summary>
         Public Sub Save(fileName As String)
-            If Me.Book.Worksheets.Count = 0 Then
-                Dim blank As ClosedXML.Excel.IXLWorksheet = Me.Book.Worksheets.Add("Sheet1")
-                Try
-                    Me.Book.SaveAs(fileName)
-                Finally
-                    blank.Delete()
-                End Try
-            Else
-                Me.Book.SaveAs(fileName)
-            End If
+            Dim blank As ClosedXML.Excel.IXLWorksheet = Nothing
+            If Me.Book.Worksheets.Count = 0 Then blank = Me.Book.Worksheets.Add("Sheet1")
+            Try
+                Dim stream As New System.IO.MemoryStream()
+                Me.Book.SaveAs(stream)
+                System.IO.File.WriteAllBytes(fileName, stream.ToArray())
+            Finally
+                If blank IsNot Nothing Then blank.Delete()
+            End Try
         End Sub
 
         Public ReadOnly Property Worksheets As WorksheetCollection
