@@ -173,7 +173,7 @@ Namespace ModelViewExport
             worksheet_InformationUnits.GetCell(propertyBand).Value.ToString().Trim(),
             worksheet_InformationUnits.GetCell(propertyName).Value.ToString().Trim())
           informationUnitsValueInfo = worksheet_InformationUnits.GetCell(unitName).Value.ToString()
-          informationUnitsValueType = worksheet_InformationUnits.GetCell(unitSymbol).Value.ToString()
+          informationUnitsValueType = Convert.ToString(worksheet_InformationUnits.GetCell(unitSymbol).Value)
           ' Unknown symbols pass through GetPropertyValueType unchanged, so the tuple may hold the
           ' raw symbol as its value type.
           valueType = GetPropertyValueType(informationUnitsValueType)
@@ -443,6 +443,7 @@ Namespace ModelViewExport
                       .GetCell(ResourceStrings.GetString(7578) & wsRowIndexPA).Value = ResourceStrings.GetString(9512)
                       .GetCell(ResourceStrings.GetString(7584) & wsRowIndexPA).Value = dataObjectAbbrev
                     End With
+                    wsRowIndexPA = wsRowIndexPA + 1
                   End If
                 End If
               End If

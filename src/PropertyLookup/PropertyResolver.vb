@@ -278,7 +278,7 @@ Friend Class PropertyResolver
 
             ' Setting the override name makes ResolveName return it before any lookup or model
             ' search.
-            If ApplyRegEx("Attribute", _propertyName) Then
+            If ApplyRegEx("Attribute\((\S+)\)", _propertyName) Then
                 If _propertyName.Equals("Name", StringComparison.CurrentCultureIgnoreCase) Then
 
                     _propertyName = "IfcBuildingStorey.Name"
@@ -287,7 +287,7 @@ Friend Class PropertyResolver
                     _isDirectName = True
                 End If
 
-            ElseIf ApplyRegEx("Name{0,}\(\{0,}Property\Set.([\S]+)\.([\S]+)\)", propValue) AndAlso propValue.Equals("") Then
+            ElseIf ApplyRegEx("Name{0,}\({0,}Property\Set.([\S]+\.[\S]+)\)", propValue) AndAlso propValue.Equals("") Then
 
                 _propertyName = ""
                 _itemAttributeSource = ""
@@ -296,7 +296,7 @@ Friend Class PropertyResolver
 
             End If
 
-        ElseIf ApplyRegEx("(\S+)\.([\S]+)", _propertyName) Then
+        ElseIf ApplyRegEx("(\S+\.[\S]+)", _propertyName) Then
 
             For Each entr In dic
                 If entr.Key = _propertyName Then

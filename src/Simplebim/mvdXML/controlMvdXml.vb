@@ -41,7 +41,7 @@ Partial Public Class controlMvdXml
         If Belritro.Simplebim.Editor.Core.Common.Settings.TryGetAddonSettingsNode(New System.Guid("00000000-0000-0000-0000-000000000000"), slModuleAddon) Then
             ' Load DLL settings
             If slModuleAddon.TryGetNode("DLL", slDll) Then
-                For Each item As ModuleConfigurationItem In Me.Configuration
+                For Each item As ModuleConfigurationItem In Me.Configuration.ToList()
                     Me.Configuration.Add(item.Key, slDll.GetStringValue(item.Key, item.Value).Value)
                 Next
             End If
@@ -115,6 +115,7 @@ Partial Public Class controlMvdXml
                     Me.LoadModelViews(Me._mvdXml)
 
                 Catch ex As Exception
+                    If sr IsNot Nothing Then sr.Close()
                     Me._mvdXml = Nothing
                     Me.SetState(0)
                     Belritro.Simplebim.Developer.Desktop.Messages.ShowError("An error occurred while importing the selected file.", "The selected file is being locked by another process. Make sure you have closed the file before continuing", "Error message:", ex, Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
@@ -197,7 +198,7 @@ Partial Public Class controlMvdXml
     End Sub
 
     Private Sub uceExchangeRequirements_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles uceExchangeRequirements.SelectionChanged
-        Me.SetState(3)
+        If Me.uceExchangeRequirements.SelectedItem IsNot Nothing Then Me.SetState(3)
     End Sub
 
     Private Sub cmdGenerate_Click(sender As System.Object, e As System.EventArgs) Handles ucmdGenerate.Click
@@ -261,26 +262,30 @@ Partial Public Class controlMvdXml
     End Sub
 
     Private Sub ApplyTemplateToModelClick(sender As System.Object, e As System.EventArgs) Handles ucmdApplyGroups.Click
+        Dim str As String = Nothing
         Try
             ' The template engine applies from a file, so the displayed workbook, including any
             ' edits made in the spreadsheet, is written to a temporary xlsx first.
-            Dim str As String = Cube.GetTempFile("xlsx")
+            str = Cube.GetTempFile("xlsx")
             Me.ussTemplateGroups.Workbook.Save(str)
             Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, str)
             System.IO.File.Delete(str)
         Catch ex As Exception
+            If str IsNot Nothing Then System.IO.File.Delete(str)
             Belritro.Simplebim.Developer.Desktop.Messages.ShowError("", ex.Message, Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
         End Try
     End Sub
 
     Private Sub ApplyTemplateToRuleClick(sender As System.Object, e As System.EventArgs) Handles ucmdApplyRules.Click
+        Dim str As String = Nothing
         Try
             ' Same flow as for groups, but using the rules workbook.
-            Dim str As String = Cube.GetTempFile("xlsx")
+            str = Cube.GetTempFile("xlsx")
             Me.ussTemplateRules.Workbook.Save(str)
             Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, str)
             System.IO.File.Delete(str)
         Catch ex As Exception
+            If str IsNot Nothing Then System.IO.File.Delete(str)
             Belritro.Simplebim.Developer.Desktop.Messages.ShowError("", ex.Message, Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
         End Try
     End Sub
@@ -321,6 +326,7 @@ Partial Public Class controlMvdXml
         ' raised outside a generation run are not collected.
         Dim frmEventLogViewerResults As New Belritro.Simplebim.Developer.Desktop.frmEventLogViewer(_events, _events.Count, icoBitmap)
         frmEventLogViewerResults.ShowDialog(Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
+        frmEventLogViewerResults.Dispose()
         _events = Nothing
         RemoveHandler Belritro.Simplebim.Developer.Core.Application.EventLogItemAdded, AddressOf OnEventLogItemAdded
     End Sub
