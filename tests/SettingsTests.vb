@@ -11,10 +11,10 @@ Public Class SettingsTests
         Control.uchkValidation.Checked = True
         Control.utxtPsetPrefix.Text = "Pset_"
         Control.utxtQuantitySetPrefix.Text = "Qto_"
-        Assert.True(Control.Config.OptionOne)
-        Assert.False(Control.Config.OptionTwo)
-        Assert.True(Control.Config.OptionThree)
-        Assert.Equal("Pset_", Control.Config.ConfigValue)
+        Assert.True(Control.Config.AddMissingProperties)
+        Assert.False(Control.Config.TrimProperties)
+        Assert.True(Control.Config.ValidateSchema)
+        Assert.Equal("Pset_", Control.Config.PropertySetPrefix)
         Palette.Unload()
 
         Dim reloaded As controlMvdXml = Show(New paletteMvdXml())
@@ -32,37 +32,37 @@ Public Class SettingsTests
         Dim notLoaded As controlMvdXml = DirectCast(palette.UserControl, controlMvdXml)
         notLoaded.uchkTrim.Checked = True
         notLoaded.utxtPsetPrefix.Text = "Early_"
-        Assert.False(notLoaded.Config.OptionTwo)
-        Assert.Equal(String.Empty, notLoaded.Config.ConfigValue)
+        Assert.False(notLoaded.Config.TrimProperties)
+        Assert.Equal(String.Empty, notLoaded.Config.PropertySetPrefix)
         notLoaded.Dispose()
 
         Control.utxtQuantitySetPrefix.Text = "Qto_"
-        Control.Config.SecondaryValue = "Stale"
+        Control.Config.QuantitySetPrefix = "Stale"
         Control.utxtCustomTemplateFile.Text = "custom.xlsx"
-        Assert.Equal("Qto_", Control.Config.SecondaryValue)
+        Assert.Equal("Qto_", Control.Config.QuantitySetPrefix)
     End Sub
 
     <Fact>
     Public Sub TextAndListValuesShareOneKeyAndAnEmptyValueRemovesIt()
         Dim config As New SimplebimConfig()
-        Assert.False(config.OptionOne)
-        Assert.Equal(String.Empty, config.ConfigValue)
+        Assert.False(config.AddMissingProperties)
+        Assert.Equal(String.Empty, config.PropertySetPrefix)
 
-        config.ConfigValues = New List(Of String) From {"", " a ", "", "b"}
-        Assert.Equal("a,,b", config.ConfigValue)
-        config.ConfigValue = "a, b"
-        Assert.Equal(New List(Of String) From {"a", " b"}, config.ConfigValues)
+        config.PropertySetPrefixes = New List(Of String) From {"", " a ", "", "b"}
+        Assert.Equal("a,,b", config.PropertySetPrefix)
+        config.PropertySetPrefix = "a, b"
+        Assert.Equal(New List(Of String) From {"a", " b"}, config.PropertySetPrefixes)
 
         Dim value As String = Nothing
-        config.ConfigValue = ""
+        config.PropertySetPrefix = ""
         Assert.False(config.Configuration.TryGetValue("mvdXml.server.url", value))
-        Assert.Empty(config.ConfigValues)
+        Assert.Empty(config.PropertySetPrefixes)
 
-        config.SecondaryValues = New List(Of String) From {" x", "y "}
-        Assert.Equal("x,y", config.SecondaryValue)
-        config.SecondaryValues = New List(Of String)
+        config.QuantitySetPrefixes = New List(Of String) From {" x", "y "}
+        Assert.Equal("x,y", config.QuantitySetPrefix)
+        config.QuantitySetPrefixes = New List(Of String)
         Assert.False(config.Configuration.TryGetValue("mvdXml.import.folder", value))
-        Assert.Equal(String.Empty, config.SecondaryValue)
+        Assert.Equal(String.Empty, config.QuantitySetPrefix)
     End Sub
 
 End Class

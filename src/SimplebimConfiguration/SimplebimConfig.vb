@@ -19,9 +19,9 @@ Class SimplebimConfig : Inherits configBase
   End Sub
 
   ''' <summary>
-  ''' Whether to register event handlers at all or not.
+  ''' Backs the "Add missing templated properties" box: write identity sources and property sets.
   ''' </summary>
-  Friend Property OptionOne As Boolean
+  Friend Property AddMissingProperties As Boolean
     Get
       Return Me.IsOn("mvdXml.config.events")
     End Get
@@ -30,7 +30,7 @@ Class SimplebimConfig : Inherits configBase
     End Set
   End Property
 
-  Friend Property OptionTwo As Boolean
+  Friend Property TrimProperties As Boolean
     Get
       Return Me.IsOn("mvdXml.import.mappings.fromentry")
     End Get
@@ -39,7 +39,7 @@ Class SimplebimConfig : Inherits configBase
     End Set
   End Property
 
-  Friend Property OptionThree As Boolean
+  Friend Property ValidateSchema As Boolean
     Get
       Return Me.IsOn("mvdXml.update.attributes.set")
     End Get
@@ -48,13 +48,13 @@ Class SimplebimConfig : Inherits configBase
     End Set
   End Property
 
-#Region "Server"
+#Region "Property set prefix"
 
   ''' <summary>
-  ''' ConfigValue and ConfigValues read and write the same key, one as raw text and the other as a
-  ''' comma-split list. A missing key reads as an empty string.
+  ''' PropertySetPrefix and PropertySetPrefixes read and write the same key, one as raw text and
+  ''' the other as a comma-split list. A missing key reads as an empty string.
   ''' </summary>
-  Friend Property ConfigValue As String
+  Friend Property PropertySetPrefix As String
     Get
       Dim onConfig As String = Nothing
       If Configuration.TryGetValue("mvdXml.server.url", onConfig) Then
@@ -73,7 +73,7 @@ Class SimplebimConfig : Inherits configBase
     End Set
   End Property
 
-  Friend Property ConfigValues As List(Of String)
+  Friend Property PropertySetPrefixes As List(Of String)
     Get
       Dim strValues As String = Nothing
 
@@ -105,12 +105,12 @@ Class SimplebimConfig : Inherits configBase
 
 #End Region
 
-#Region "Import folder"
+#Region "Quantity set prefix"
 
   ''' <summary>
-  ''' Same pattern as the server values, here for the import folder key.
+  ''' Same pattern as the property set prefix, here for the quantity set prefix.
   ''' </summary>
-  Friend Property SecondaryValue As String
+  Friend Property QuantitySetPrefix As String
     Get
       Dim value As String = Nothing
 
@@ -129,7 +129,7 @@ Class SimplebimConfig : Inherits configBase
     End Set
   End Property
 
-  Friend Property SecondaryValues As List(Of String)
+  Friend Property QuantitySetPrefixes As List(Of String)
     Get
       Dim strValues As String = Nothing
 

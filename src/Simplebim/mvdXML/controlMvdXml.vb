@@ -46,11 +46,11 @@ Partial Public Class controlMvdXml
                 Next
             End If
         End If
-        Me.uchkMissingProperties.Checked = Me.Config.OptionOne
-        Me.uchkTrim.Checked = Me.Config.OptionTwo
-        Me.uchkValidation.Checked = Me.Config.OptionThree
-        Me.utxtPsetPrefix.Text = Me.Config.ConfigValue
-        Me.utxtQuantitySetPrefix.Text = Me.Config.SecondaryValue
+        Me.uchkMissingProperties.Checked = Me.Config.AddMissingProperties
+        Me.uchkTrim.Checked = Me.Config.TrimProperties
+        Me.uchkValidation.Checked = Me.Config.ValidateSchema
+        Me.utxtPsetPrefix.Text = Me.Config.PropertySetPrefix
+        Me.utxtQuantitySetPrefix.Text = Me.Config.QuantitySetPrefix
         ' Set last, because until now the change handlers ignore control events, so the designer
         ' defaults from InitializeComponent and the assignments above never write back into
         ' Config.
@@ -241,8 +241,8 @@ Partial Public Class controlMvdXml
                 Me.ussTemplateRules.Workbook = wbxDocRule
                 Dim exporter As ModelViewExport.ModelViewExcelExporter = _
                     New ModelViewExport.ModelViewExcelExporter(Me._dcMv, Me._modelView, er3)
-                exporter.WriteWorkbook(wbxDocGroups, wbxDocRule, Me._attributeRuleTemplateMap, Me.Config.OptionOne, Me.Config.OptionTwo _
-                                       , Me.Config.OptionThree, Me.Config.ConfigValues, Me.Config.SecondaryValues, Me._dcMv.Model)
+                exporter.WriteWorkbook(wbxDocGroups, wbxDocRule, Me._attributeRuleTemplateMap, Me.Config.AddMissingProperties, Me.Config.TrimProperties _
+                                       , Me.Config.ValidateSchema, Me.Config.PropertySetPrefixes, Me.Config.QuantitySetPrefixes, Me._dcMv.Model)
                 Me.SetState(4)
             Else
                 Belritro.Simplebim.Developer.Core.Application.ReportError("Template (COBIEmvdXML.xlsx) file could not be found")
@@ -379,22 +379,22 @@ Partial Public Class controlMvdXml
     Private Sub cbChkValidation_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkValidation.CheckedChanged
         ' Ignored until LoadSettings has finished populating the controls.
         If Me._eventsEnabled = False Then Return
-        Me.Config.OptionThree = Me.uchkValidation.Checked
+        Me.Config.ValidateSchema = Me.uchkValidation.Checked
     End Sub
 
     Private Sub cbChkTrim_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkTrim.CheckedChanged
         If Me._eventsEnabled = False Then Return
-        Me.Config.OptionTwo = Me.uchkTrim.Checked
+        Me.Config.TrimProperties = Me.uchkTrim.Checked
     End Sub
 
     Private Sub cbChkMissingProperties_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkMissingProperties.CheckedChanged
         If Me._eventsEnabled = False Then Return
-        Me.Config.OptionOne = Me.uchkMissingProperties.Checked
+        Me.Config.AddMissingProperties = Me.uchkMissingProperties.Checked
     End Sub
 
     Private Sub cmbPsetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtPsetPrefix.ValueChanged
         If Me._eventsEnabled = False Then Return
-        Me.Config.ConfigValue = Me.utxtPsetPrefix.Text
+        Me.Config.PropertySetPrefix = Me.utxtPsetPrefix.Text
     End Sub
 
     ''' <summary>
@@ -403,7 +403,7 @@ Partial Public Class controlMvdXml
     ''' </summary>
     Private Sub cmbQuantitySetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtQuantitySetPrefix.ValueChanged, utxtCustomTemplateFile.ValueChanged
         If Me._eventsEnabled = True Then
-            Me.Config.SecondaryValue = Me.utxtQuantitySetPrefix.Text
+            Me.Config.QuantitySetPrefix = Me.utxtQuantitySetPrefix.Text
         End If
     End Sub
 
