@@ -489,7 +489,7 @@ Namespace ModelViewExport
                       CoreApplication.ReportWarning(String.Format(ResourceStrings.GetString(9590), mvdConcept.name))
                     Else
                       propertySetName = templateRule.ResolveName(informationUnits, _dcModelView.Model)
-                      informationUnitsValueType = templateRule.GetLookupTertiary(informationUnits)
+                      informationUnitsValueType = templateRule.GetUnitSymbol(informationUnits)
 
                       ' Everything from here down to the data cube rows is gated by
                       ' writeIdentities, so column views and data cube rows for concepts are
@@ -500,9 +500,9 @@ Namespace ModelViewExport
                         ' and a rule with neither prefix writes no identity row.
                         If Not existingPsets.Contains(propertySetName) Then
                           existingPsets.Add(propertySetName)
-                          If templateRule.HasIncludedPrefix() Then
+                          If templateRule.HasPropertySetPrefix() Then
                             TemplateExporter.WritePropertySetIdentityRows(New TemplateItem.AddPropertySetIdentityToCube(ResourceStrings.GetString(8022), propertySetName, templateRule.PropertyName, String.Empty, String.Empty, templateRule.GetScope(), templateRule.PropertyName, informationUnitsValueType), ws_ExportsCommodities, wsRowIndexCIP, wsRowIndexCE)
-                          ElseIf templateRule.HasExcludedPrefix() Then
+                          ElseIf templateRule.HasQuantitySetPrefix() Then
                             ' ---------------------------------------------------------------------------
                             ' Establish new row in worksheet
                             ' ---------------------------------------------------------------------------

@@ -6,16 +6,16 @@ Namespace PropertyLookup
 Friend Class PropertyResolver
 
     Dim _name As String
-    Dim _parentClass As String
+    Dim _scope As String
     Dim _propertyName As String
     Dim _requiredValue As String
     Dim _isFiltered As Boolean
     Dim _isDerived As Boolean
     Dim _isStrict As Boolean
     Dim _isDirectName As Boolean
-    Dim _parentTypes As List(Of String)
-    Dim _parentPredefinedTypes As List(Of String)
-    Dim _itemAttributeSource As String
+    Dim _propertySetPrefixes As List(Of String)
+    Dim _quantitySetPrefixes As List(Of String)
+    Dim _overrideName As String
 
 #Region " Properties "
 
@@ -37,14 +37,14 @@ Friend Class PropertyResolver
 
     ''' <summary>
     ''' The parameterless constructor leaves the prefix lists as Nothing; the HasScope guard returns
-    ''' before the loop because _parentClass is also Nothing then.
+    ''' before the loop because _scope is also Nothing then.
     ''' </summary>
-    Friend Function HasIncludedPrefix() As Boolean
+    Friend Function HasPropertySetPrefix() As Boolean
         If Not HasScope() Then
             Return False
         End If
 
-        For Each prefix In _parentTypes
+        For Each prefix In _propertySetPrefixes
             If GetScope().StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then
                 Return True
             End If
@@ -54,15 +54,15 @@ Friend Class PropertyResolver
     End Function
 
     ''' <summary>
-    ''' This uses the same guard as HasIncludedPrefix; matching is case-insensitive and only the
-    ''' start of the scope is compared.
+    ''' This uses the same guard as HasPropertySetPrefix; matching is case-insensitive and only
+    ''' the start of the scope is compared.
     ''' </summary>
-    Friend Function HasExcludedPrefix() As Boolean
+    Friend Function HasQuantitySetPrefix() As Boolean
         If Not HasScope() Then
             Return False
         End If
 
-        For Each prefix In _parentPredefinedTypes
+        For Each prefix In _quantitySetPrefixes
             If GetScope().StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then
                 Return True
             End If
@@ -72,7 +72,7 @@ Friend Class PropertyResolver
     End Function
 
     Friend Function HasScope() As Boolean
-        Return Not String.IsNullOrWhiteSpace(_parentClass)
+        Return Not String.IsNullOrWhiteSpace(_scope)
     End Function
 
     ''' <summary>
@@ -84,7 +84,7 @@ Friend Class PropertyResolver
     End Function
 
     Friend Function GetScope() As String
-        Return _parentClass
+        Return _scope
     End Function
 
     Friend Property PropertyName As String
@@ -96,8 +96,8 @@ Friend Class PropertyResolver
         End Set
     End Property
 
-    Public Function GetIncludedPrefixes() As List(Of String)
-        Return _parentTypes
+    Public Function GetPropertySetPrefixes() As List(Of String)
+        Return _propertySetPrefixes
     End Function
 
     Friend Function GetFallback() As String
@@ -118,13 +118,13 @@ Friend Class PropertyResolver
         If Not String.IsNullOrEmpty(GetOverrideName()) Then
             result = GetOverrideName()
         Else
-            key = String.Format("", _parentClass, _propertyName)
+            key = String.Format("", _scope, _propertyName)
             If lookup.TryGetValue(key, entry) Then
                 result = entry.Item1
             ElseIf Not GetIsDerived() Then
                 If _isDirectName Then
                     result = PropertyName
-                ElseIf CreateMVDXMLRuleChk(GetScope(), PropertyName, model, sourceKey) Then
+                ElseIf TryGetColumnSourceKey(GetScope(), PropertyName, model, sourceKey) Then
                     result = sourceKey
                 Else
                     result = String.Format("", GetScope(), PropertyName)
@@ -156,7 +156,7 @@ Friend Class PropertyResolver
     ''' This uses the same key as ResolveName but returns Item2; a missing key gives String.Empty,
     ''' not Nothing.
     ''' </summary>
-    Friend Function GetLookupSecondary(lookup As Dictionary(Of String, Tuple(Of String, String, String))) As String
+    Friend Function GetValueType(lookup As Dictionary(Of String, Tuple(Of String, String, String))) As String
         Dim result As String
         Dim key As String
         Dim entry As Tuple(Of String, String, String) = Nothing
@@ -164,7 +164,7 @@ Friend Class PropertyResolver
         If _propertyName = "IfcBuildingStorey.Name" OrElse _propertyName = "" Then
             result = ""
         Else
-            key = String.Format("", _parentClass, _propertyName)
+            key = String.Format("", _scope, _propertyName)
             If lookup.TryGetValue(key, entry) Then
                 result = entry.Item2
             Else
@@ -176,10 +176,10 @@ Friend Class PropertyResolver
     End Function
 
     ''' <summary>
-    ''' This is the Item3 counterpart of GetLookupSecondary, with the same storey-name and
+    ''' This is the Item3 counterpart of GetValueType, with the same storey-name and
     ''' missing-key handling.
     ''' </summary>
-    Friend Function GetLookupTertiary(lookup As Dictionary(Of String, Tuple(Of String, String, String))) As String
+    Friend Function GetUnitSymbol(lookup As Dictionary(Of String, Tuple(Of String, String, String))) As String
         Dim result As String
         Dim key As String
         Dim entry As Tuple(Of String, String, String) = Nothing
@@ -187,7 +187,7 @@ Friend Class PropertyResolver
         If _propertyName = "IfcBuildingStorey.Name" OrElse _propertyName = "" Then
             result = ""
         Else
-            key = String.Format("", _parentClass, _propertyName)
+            key = String.Format("", _scope, _propertyName)
             If lookup.TryGetValue(key, entry) Then
                 result = entry.Item3
             Else
@@ -199,11 +199,11 @@ Friend Class PropertyResolver
     End Function
 
     Friend Function GetOverrideName() As String
-        Return _itemAttributeSource
+        Return _overrideName
     End Function
 
     Friend Sub SetOverrideName(value As String)
-        _itemAttributeSource = value
+        _overrideName = value
     End Sub
 
 #End Region
@@ -217,26 +217,26 @@ Friend Class PropertyResolver
         _name = String.Empty
     End Sub
 
-    Friend Sub New(n As String,
-            p As String,
-            dic As Dictionary(Of String, String),
-            pTypes As List(Of String),
-            pPredTypes As List(Of String))
-        _name = n
-        _parentClass = p
-        _parentTypes = pTypes
-        _parentPredefinedTypes = pPredTypes
+    Friend Sub New(sourceText As String,
+            scope As String,
+            proposedAttributes As Dictionary(Of String, String),
+            propertySetPrefixes As List(Of String),
+            quantitySetPrefixes As List(Of String))
+        _name = sourceText
+        _scope = scope
+        _propertySetPrefixes = propertySetPrefixes
+        _quantitySetPrefixes = quantitySetPrefixes
 
         ' The first setup that returns True wins, because AndAlso stops at it: primary, then
         ' secondary, then attribute. SetPropertyModel runs only when all three fail, and its
         ' result is ignored.
-        If Not SetPrimaryModel() AndAlso Not SetSecondaryModel() AndAlso Not SetAttributeModel(dic) Then
-            SetPropertyModel(dic)
+        If Not SetPrimaryModel() AndAlso Not SetSecondaryModel() AndAlso Not SetAttributeModel(proposedAttributes) Then
+            SetPropertyModel(proposedAttributes)
         End If
 
     End Sub
 
-    Private Function SetAttributeModel(dic As Dictionary(Of String, String)) As Boolean
+    Private Function SetAttributeModel(proposedAttributes As Dictionary(Of String, String)) As Boolean
         Dim propValue As String = Nothing
 
         If ApplyRegEx("(ENTITYREFERENCE)", propValue) Then
@@ -244,15 +244,16 @@ Friend Class PropertyResolver
 
             ' Key comparison is ordinal and case-sensitive; a name with no entry keeps the matched
             ' text.
-            For Each entr In dic
+            For Each entr In proposedAttributes
                 If entr.Key = _propertyName Then
                     _propertyName = entr.Value
                     Exit For
                 End If
             Next
 
-            ' propValue still holds the raw matched reference, not the name mapped from dic, so
-            ' the required value is read from the parentheses after the raw text.
+            ' propValue still holds the raw matched reference, not the name mapped from
+            ' proposedAttributes, so the required value is read from the parentheses after the raw
+            ' text.
             If ApplyRegEx(propValue & "\((\S+)\)", _requiredValue) Then
                 _isDerived = False
                 _isStrict = False
@@ -263,7 +264,7 @@ Friend Class PropertyResolver
         Return False
     End Function
 
-    Private Function SetPropertyModel(dic As Dictionary(Of String, String)) As Boolean
+    Private Function SetPropertyModel(proposedAttributes As Dictionary(Of String, String)) As Boolean
         Dim propValue As String = Nothing
 
         If _name.IndexOf("", 0, StringComparison.CurrentCultureIgnoreCase) > -1 Then
@@ -282,7 +283,7 @@ Friend Class PropertyResolver
                 If _propertyName.Equals("Name", StringComparison.CurrentCultureIgnoreCase) Then
 
                     _propertyName = "IfcBuildingStorey.Name"
-                    _itemAttributeSource = "IfcBuildingStorey.Name"
+                    _overrideName = "IfcBuildingStorey.Name"
                     _isDerived = True
                     _isDirectName = True
                 End If
@@ -290,7 +291,7 @@ Friend Class PropertyResolver
             ElseIf ApplyRegEx("Name{0,}\({0,}Property\Set.([\S]+\.[\S]+)\)", propValue) AndAlso propValue.Equals("") Then
 
                 _propertyName = ""
-                _itemAttributeSource = ""
+                _overrideName = ""
                 _isDerived = True
                 _isDirectName = True
 
@@ -298,7 +299,7 @@ Friend Class PropertyResolver
 
         ElseIf ApplyRegEx("(\S+\.[\S]+)", _propertyName) Then
 
-            For Each entr In dic
+            For Each entr In proposedAttributes
                 If entr.Key = _propertyName Then
                     _propertyName = entr.Value
                     Exit For
@@ -328,15 +329,15 @@ Friend Class PropertyResolver
     End Function
 
     ''' <summary>
-    ''' Prefixes are tried in order. A matching prefix overwrites _parentClass with the captured
+    ''' Prefixes are tried in order. A matching prefix overwrites _scope with the captured
     ''' text and sets _isDerived and _isStrict even when no suffix matches, so a False result can
     ''' still leave the scope and flags changed.
     ''' </summary>
     Private Function SetPrefixModel(prefixes As String(), suffixes As String(), strict As Boolean) As Boolean
 
         For Each prefix In prefixes
-            If ApplyRegEx(prefix & "\((\S+)\)", _parentClass) Then
-                _isDerived = Not _parentClass.StartsWith("", StringComparison.OrdinalIgnoreCase)
+            If ApplyRegEx(prefix & "\((\S+)\)", _scope) Then
+                _isDerived = Not _scope.StartsWith("", StringComparison.OrdinalIgnoreCase)
                 _isStrict = strict
 
                 For Each suffix In suffixes
@@ -352,38 +353,38 @@ Friend Class PropertyResolver
     End Function
 
     ''' <summary>
-    ''' The first table with an identity named sNa wins, then the first column identity named sPv,
-    ''' both compared case-insensitively. It returns False both when no table matches and when no
-    ''' column matches.
+    ''' The first table with an identity named tableName wins, then the first column identity named
+    ''' columnName, both compared case-insensitively. It returns False both when no table matches
+    ''' and when no column matches.
     ''' </summary>
-    Private Function CreateMVDXMLRuleChk(ByVal sNa As String,
-                                         ByVal sPv As String,
-                                         ByVal model As Model,
-                                         ByRef ifcClss As String) As Boolean
+    Private Function TryGetColumnSourceKey(ByVal tableName As String,
+                                           ByVal columnName As String,
+                                           ByVal model As Model,
+                                           ByRef sourceKey As String) As Boolean
 
-        Dim fndItem As Table = Nothing
+        Dim foundTable As Table = Nothing
 
-        For Each _t In model.Tables 'search for the Table. Type = sNa'
-            For Each itm In _t.Identities
-                If itm.Name.Equals(sNa, StringComparison.OrdinalIgnoreCase) Then
-                    fndItem = _t
+        For Each dcTable In model.Tables 'search for the Table. Type = tableName'
+            For Each identity In dcTable.Identities
+                If identity.Name.Equals(tableName, StringComparison.OrdinalIgnoreCase) Then
+                    foundTable = dcTable
                     Exit For
                 End If
             Next
 
-            If fndItem IsNot Nothing Then
+            If foundTable IsNot Nothing Then
                 Exit For
             End If
         Next
 
-        If fndItem IsNot Nothing Then
-            For Each col In fndItem.Columns
-                For Each cI In col.Identities
-                    If cI.Name.Equals(sPv, StringComparison.OrdinalIgnoreCase) Then
+        If foundTable IsNot Nothing Then
+            For Each col In foundTable.Columns
+                For Each columnIdentity In col.Identities
+                    If columnIdentity.Name.Equals(columnName, StringComparison.OrdinalIgnoreCase) Then
                         'Actually: More then one possibility to attach the Value of a Property Set to the Class... 
                         'changing semantic....  we do not care now.
 
-                        ifcClss = cI.SourceKey
+                        sourceKey = columnIdentity.SourceKey
                         Return True
                     End If
                 Next
@@ -396,20 +397,20 @@ Friend Class PropertyResolver
     End Function
 
     ''' <summary>
-    ''' The pattern is always matched against _name, never against pv. Groups.Count includes group
-    ''' 0, so a pattern with no capture group yields the whole match and one group yields group 1.
-    ''' With two or more groups the method returns False and leaves pv unchanged.
+    ''' The pattern is always matched against _name, never against value. Groups.Count includes
+    ''' group 0, so a pattern with no capture group yields the whole match and one group yields
+    ''' group 1. With two or more groups the method returns False and leaves value unchanged.
     ''' </summary>
-    Private Function ApplyRegEx(searchpattern As String, ByRef pv As String) As Boolean
+    Private Function ApplyRegEx(pattern As String, ByRef value As String) As Boolean
 
-        Dim match As Match = Regex.Match(_name, searchpattern)
+        Dim match As Match = Regex.Match(_name, pattern)
 
         If match.Success Then
             If match.Groups.Count = 1 Then
-                pv = match.Value.Trim
+                value = match.Value.Trim
                 Return True
             ElseIf match.Groups.Count = 2 Then
-                pv = match.Groups(1).Value.Trim
+                value = match.Groups(1).Value.Trim
                 Return True
             End If
         End If
