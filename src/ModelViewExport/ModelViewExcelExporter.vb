@@ -65,7 +65,7 @@ Namespace ModelViewExport
       Dim requirementFound As Boolean
       Dim templateRule As PropertyResolver = Nothing
       Dim informationUnits As Dictionary(Of String, Tuple(Of String, String, String))
-      Dim cnt1 As Integer
+      Dim informationUnitsRow As Integer
       Dim informationUnitsKey As String
       Dim informationUnitsValueInfo As String
       Dim valueType As String
@@ -152,11 +152,11 @@ Namespace ModelViewExport
         ' VALUE: Tuple of ( 0: UnitName, 1: ValueType, 2: UnitSymbol )
         ' ----------------------------------------------------------------------------------------------------------
         worksheet_InformationUnits = mvdXMLWorkbook.Worksheets(ResourceStrings.GetString(154))
-        cnt1 = 5
-        propertyBand = ResourceStrings.GetString(7548) & cnt1
-        propertyName = ResourceStrings.GetString(7554) & cnt1
-        unitSymbol = ResourceStrings.GetString(7560) & cnt1
-        unitName = ResourceStrings.GetString(7566) & cnt1
+        informationUnitsRow = 5
+        propertyBand = ResourceStrings.GetString(7548) & informationUnitsRow
+        propertyName = ResourceStrings.GetString(7554) & informationUnitsRow
+        unitSymbol = ResourceStrings.GetString(7560) & informationUnitsRow
+        unitName = ResourceStrings.GetString(7566) & informationUnitsRow
 
         ' Reading starts at row 5 and stops at the first row where band, property name or unit
         ' name is empty. Rows after a gap are not read.
@@ -188,13 +188,13 @@ Namespace ModelViewExport
           ' ----------------------------------------------------------------------------------------------------------------------------------------------
           '   Determine next line for information unit
           ' ----------------------------------------------------------------------------------------------------------------------------------------------
-          cnt1 = cnt1 + 1
-          propertyBand = ResourceStrings.GetString(7548) & cnt1
-          propertyName = ResourceStrings.GetString(7554) & cnt1
-          unitSymbol = ResourceStrings.GetString(7560) & cnt1
+          informationUnitsRow = informationUnitsRow + 1
+          propertyBand = ResourceStrings.GetString(7548) & informationUnitsRow
+          propertyName = ResourceStrings.GetString(7554) & informationUnitsRow
+          unitSymbol = ResourceStrings.GetString(7560) & informationUnitsRow
           ' The unit name cell for the following rows is built with a format string, while the
           ' first row used concatenation. Both must address the same column.
-          unitName = String.Format(ResourceStrings.GetString(8250), cnt1)
+          unitName = String.Format(ResourceStrings.GetString(8250), informationUnitsRow)
         Loop
         ' ------------------------------------------------------------------------------------------------------------------------------------------------
         '   Remove this worksheet from the mvd XML workbook (no need for entries)

@@ -128,11 +128,11 @@ Partial Public Class controlMvdXml
 
     End Sub
 
-    Private Sub LoadModelViews(mv4 As mvdXML)
+    Private Sub LoadModelViews(document As mvdXML)
 
         ' Model views are appended, which relies on the SetState(0) in the caller having cleared
         ' the list.
-        For Each mv As ModelView In mv4.Views
+        For Each mv As ModelView In document.Views
             Me.uceModelViews.Items.Add(mv, mv.name)
         Next
 
@@ -140,7 +140,7 @@ Partial Public Class controlMvdXml
         ' where both are non-empty and differ are kept. A template without rules still gets an
         ' empty map. For a duplicate template uuid or rule ID, the first occurrence wins.
         Me._attributeRuleTemplateMap = New Dictionary(Of String, Dictionary(Of String, String))
-        For Each item As ConceptTemplate In mv4.Templates
+        For Each item As ConceptTemplate In document.Templates
             If Me._attributeRuleTemplateMap.ContainsKey(item.uuid) = False Then
                 Dim attributeMap As New Dictionary(Of String, String)()
                 Me._attributeRuleTemplateMap.Add(item.uuid, attributeMap)
@@ -183,8 +183,8 @@ Partial Public Class controlMvdXml
         End Try
     End Sub
 
-    Private Sub LoadExchangeRequirements(mv4 As ModelView)
-        Me._modelView = mv4
+    Private Sub LoadExchangeRequirements(modelView As ModelView)
+        Me._modelView = modelView
         ' State 2 does not clear this list, so it is emptied here before refilling it from the
         ' chosen view.
         Me.uceExchangeRequirements.Items.Clear()
@@ -205,7 +205,7 @@ Partial Public Class controlMvdXml
         Me.GenerateTemplate(DirectCast(Me.uceExchangeRequirements.SelectedItem.DataValue, ModelViewExchangeRequirement))
     End Sub
 
-    Private Sub GenerateTemplate(er3 As ModelViewExchangeRequirement)
+    Private Sub GenerateTemplate(exchangeRequirement As ModelViewExchangeRequirement)
         Dim wbxDocGroups As Infragistics.Documents.Excel.Workbook = Nothing
         Dim wbxDocRule As Infragistics.Documents.Excel.Workbook = Nothing
         ' _events must exist before the handler is attached, since OnEventLogItemAdded adds to it
@@ -240,7 +240,7 @@ Partial Public Class controlMvdXml
                 Me.ussTemplateGroups.Workbook = wbxDocGroups
                 Me.ussTemplateRules.Workbook = wbxDocRule
                 Dim exporter As ModelViewExport.ModelViewExcelExporter = _
-                    New ModelViewExport.ModelViewExcelExporter(Me._dcMv, Me._modelView, er3)
+                    New ModelViewExport.ModelViewExcelExporter(Me._dcMv, Me._modelView, exchangeRequirement)
                 exporter.WriteWorkbook(wbxDocGroups, wbxDocRule, Me._attributeRuleTemplateMap, Me.Config.AddMissingProperties, Me.Config.TrimProperties _
                                        , Me.Config.ValidateSchema, Me.Config.PropertySetPrefixes, Me.Config.QuantitySetPrefixes, Me._dcMv.Model)
                 Me.SetState(4)
@@ -262,30 +262,30 @@ Partial Public Class controlMvdXml
     End Sub
 
     Private Sub ApplyTemplateToModelClick(sender As System.Object, e As System.EventArgs) Handles ucmdApplyGroups.Click
-        Dim str As String = Nothing
+        Dim tempFile As String = Nothing
         Try
             ' The template engine applies from a file, so the displayed workbook, including any
             ' edits made in the spreadsheet, is written to a temporary xlsx first.
-            str = Cube.GetTempFile("xlsx")
-            Me.ussTemplateGroups.Workbook.Save(str)
-            Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, str)
-            System.IO.File.Delete(str)
+            tempFile = Cube.GetTempFile("xlsx")
+            Me.ussTemplateGroups.Workbook.Save(tempFile)
+            Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, tempFile)
+            System.IO.File.Delete(tempFile)
         Catch ex As Exception
-            If str IsNot Nothing Then System.IO.File.Delete(str)
+            If tempFile IsNot Nothing Then System.IO.File.Delete(tempFile)
             Belritro.Simplebim.Developer.Desktop.Messages.ShowError("", ex.Message, Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
         End Try
     End Sub
 
     Private Sub ApplyTemplateToRuleClick(sender As System.Object, e As System.EventArgs) Handles ucmdApplyRules.Click
-        Dim str As String = Nothing
+        Dim tempFile As String = Nothing
         Try
             ' Same flow as for groups, but using the rules workbook.
-            str = Cube.GetTempFile("xlsx")
-            Me.ussTemplateRules.Workbook.Save(str)
-            Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, str)
-            System.IO.File.Delete(str)
+            tempFile = Cube.GetTempFile("xlsx")
+            Me.ussTemplateRules.Workbook.Save(tempFile)
+            Belritro.Simplebim.Editor.Core.Template.TemplateEngine.ApplyTemplateFromFile(Me._dcMv, tempFile)
+            System.IO.File.Delete(tempFile)
         Catch ex As Exception
-            If str IsNot Nothing Then System.IO.File.Delete(str)
+            If tempFile IsNot Nothing Then System.IO.File.Delete(tempFile)
             Belritro.Simplebim.Developer.Desktop.Messages.ShowError("", ex.Message, Belritro.Simplebim.Editor.Desktop.Common.Broker.Frame)
         End Try
     End Sub

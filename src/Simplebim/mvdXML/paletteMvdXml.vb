@@ -3,7 +3,7 @@ Namespace Simplebim.mvdXML
         Implements Belritro.Simplebim.Developer.Desktop.IPaletteModule
 
         Private _instanceGuid As Guid
-        Private _singleModelView As controlMvdXml
+        Private _control As controlMvdXml
         Private _player As Belritro.Simplebim.Developer.Desktop.Players.SingleModelPlayer
 
         ''' <summary>
@@ -11,10 +11,10 @@ Namespace Simplebim.mvdXML
         ''' SetPlayer must come first with a player that has an active view.
         ''' </summary>
         Friend Function GetOrCreateControl() As controlMvdXml
-            If _singleModelView Is Nothing Then
-                _singleModelView = New controlMvdXml(_player.ActiveModelView.ModelView)
+            If _control Is Nothing Then
+                _control = New controlMvdXml(_player.ActiveModelView.ModelView)
             End If
-            Return _singleModelView
+            Return _control
         End Function
 
         Public ReadOnly Property Guid As Guid Implements Belritro.Simplebim.Developer.Desktop.IModule.Guid
@@ -76,11 +76,11 @@ Namespace Simplebim.mvdXML
         End Sub
 
         Public Sub Unload() Implements Belritro.Simplebim.Developer.Desktop.IModule.Unload
-            If Not _singleModelView Is Nothing Then
+            If Not _control Is Nothing Then
                 ' Settings are saved only if the control was created; clearing it makes the next
                 ' request build a new control.
-                _singleModelView.SaveSettings()
-                _singleModelView = Nothing
+                _control.SaveSettings()
+                _control = Nothing
             End If
             ' After Unload, SetPlayer must run again before the control is requested.
             _player = Nothing
