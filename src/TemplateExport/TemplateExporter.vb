@@ -25,11 +25,11 @@ Namespace TemplateExport
 
         Friend Shared Sub WritePropertySetIdentityRows(item As AddPropertySetIdentityToCube, sheet As Worksheet, ByRef row As Integer, ByRef rowCount As Integer)
             sheet.Rows.Insert(row, 1)
-            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7548) & CStr(row)).Value = DirectCast(item, AddIdentityToCubeBase).IdentitySourceKey
-            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7554) & CStr(row)).Value = DirectCast(item, AddIdentityToCubeBase).IdentityKey
-            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7560) & CStr(row)).Value = DirectCast(item, AddIdentityToCubeBase).Name
-            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7566) & CStr(row)).Value = DirectCast(item, AddIdentityToCubeBase).Description
-            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7572) & CStr(row)).Value = DirectCast(item, AddIdentityToCubeBase).Reference
+            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7548) & CStr(row)).Value = item.IdentitySourceKey
+            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7554) & CStr(row)).Value = item.IdentityKey
+            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7560) & CStr(row)).Value = item.Name
+            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7566) & CStr(row)).Value = item.Description
+            sheet.GetCell(StringCatalog.ResourceStrings.GetString(7572) & CStr(row)).Value = item.Reference
             sheet.GetCell(StringCatalog.ResourceStrings.GetString(7578) & CStr(row)).Value = item.PropertySetNameValue
             sheet.GetCell(StringCatalog.ResourceStrings.GetString(7584) & CStr(row)).Value = item.PropertyNameValue
             sheet.GetCell(StringCatalog.ResourceStrings.GetString(7590) & CStr(row)).Value = item.PropertyIfcTypeValue

@@ -62,8 +62,7 @@ Public Class addonMvdXml : Implements IDesktopAddonModule : Implements IWithModu
   Public ReadOnly Property Modules As ObjectModel.ReadOnlyCollection(Of Guid) Implements IDesktopAddonModule.Modules
     Get
       ' A fresh empty list on each call, so no other module is listed as required.
-      Dim tmp As List(Of Guid) = New List(Of Guid)
-      Return tmp.AsReadOnly
+      Return New List(Of Guid)().AsReadOnly
     End Get
   End Property
 

@@ -33,7 +33,7 @@ Public Class workspaceMvdXml
         Get
             ' Checked on every read, not cached like Layout, so the result follows the version
             ' reported at that moment.
-            If VersionCheck.VersionChecker.CheckVersionCompatibility(CType(Versioning.VersionHolder.Version(), Developer.Core.Version), Name, True) Then
+            If VersionCheck.VersionChecker.CheckVersionCompatibility(Versioning.VersionHolder.Version, Name, True) Then
                 Return True
             Else
                 Return False
