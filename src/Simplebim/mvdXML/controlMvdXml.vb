@@ -169,7 +169,7 @@ Partial Public Class controlMvdXml
 
     End Sub
 
-    Private Sub uceModelViews_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles uceModelViews.SelectionChanged
+    Private Sub uceModelViews_SelectionChanged(sender As System.Object, e As System.EventArgs) Handles uceModelViews.SelectionChanged
         Try
             ' This runs before loading, because the load may auto-select a single requirement and
             ' move to state 3. Calling SetState(2) afterwards would disable Generate again.
@@ -197,7 +197,7 @@ Partial Public Class controlMvdXml
         End If
     End Sub
 
-    Private Sub uceExchangeRequirements_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles uceExchangeRequirements.SelectionChanged
+    Private Sub uceExchangeRequirements_SelectionChanged(sender As System.Object, e As System.EventArgs) Handles uceExchangeRequirements.SelectionChanged
         If Me.uceExchangeRequirements.SelectedItem IsNot Nothing Then Me.SetState(3)
     End Sub
 
@@ -376,23 +376,23 @@ Partial Public Class controlMvdXml
         End If
     End Sub
 
-    Private Sub cbChkValidation_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkValidation.CheckedChanged
+    Private Sub uchkValidation_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkValidation.CheckedChanged
         ' Ignored until LoadSettings has finished populating the controls.
         If Me._eventsEnabled = False Then Return
         Me.Config.ValidateSchema = Me.uchkValidation.Checked
     End Sub
 
-    Private Sub cbChkTrim_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkTrim.CheckedChanged
+    Private Sub uchkTrim_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkTrim.CheckedChanged
         If Me._eventsEnabled = False Then Return
         Me.Config.TrimProperties = Me.uchkTrim.Checked
     End Sub
 
-    Private Sub cbChkMissingProperties_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkMissingProperties.CheckedChanged
+    Private Sub uchkMissingProperties_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles uchkMissingProperties.CheckedChanged
         If Me._eventsEnabled = False Then Return
         Me.Config.AddMissingProperties = Me.uchkMissingProperties.Checked
     End Sub
 
-    Private Sub cmbPsetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtPsetPrefix.ValueChanged
+    Private Sub utxtPsetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtPsetPrefix.ValueChanged
         If Me._eventsEnabled = False Then Return
         Me.Config.PropertySetPrefix = Me.utxtPsetPrefix.Text
     End Sub
@@ -401,7 +401,7 @@ Partial Public Class controlMvdXml
     ''' This handler is also wired to the custom template box. Either way only the quantity prefix
     ''' is copied. The template path is read straight from the text box when generating.
     ''' </summary>
-    Private Sub cmbQuantitySetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtQuantitySetPrefix.ValueChanged, utxtCustomTemplateFile.ValueChanged
+    Private Sub utxtQuantitySetPrefix_ValueChanged(sender As Object, e As System.EventArgs) Handles utxtQuantitySetPrefix.ValueChanged, utxtCustomTemplateFile.ValueChanged
         If Me._eventsEnabled = True Then
             Me.Config.QuantitySetPrefix = Me.utxtQuantitySetPrefix.Text
         End If
